@@ -171,12 +171,27 @@ Public Class frmUpdateKES
         End If
     End Sub
 
+    Private Sub CompressPage(ByVal kesPage As FILESYSTEMLib.PAGE, ByRef bChangeMade As Boolean)
+        ' The same relative temporary file as RemoveCPC: a compressed black-and-white TIFF.
+        Dim tempFileName As String = "CmpKesBW.tif"
+
+        ' Only a TIFF text picture that is not compressed yet; a CPC page is left to RemoveCPC.
+        If kesPage.ContainsTextPicture And Not kesPage.TextPictureIsCPC Then
+            If Not kesPage.TextPictureIsCompressed Then
+                kesPage.CopyTextPictureToFile(tempFileName)
+                axImgProc.CompressTIFF(tempFileName)
+                kesPage.CopyTextPictureToPage(tempFileName, True)
+                bChangeMade = True
+            End If
+        End If
+    End Sub
+
     ''' <summary>
-    ''' The parameter is ByRef so the caller's variable is cleared as well. It must hold a COM
-    ''' object.
+    ''' The parameter is ByRef so the caller's variable is cleared as well. Only a COM object is
+    ''' released.
     ''' </summary>
     Private Sub comRelease(ByRef o As Object)
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(o)
+        If System.Runtime.InteropServices.Marshal.IsComObject(o) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(o)
         o = Nothing
     End Sub
 
