@@ -19,8 +19,8 @@ Public Class frmUpdateKES
         If dlgOpen.ShowDialog() = DialogResult.OK Then
             tbxIn.Text() = dlgOpen.FileName
         End If
-        ' Picking a new input re-arms the button after a finished run.
-        btnOK.Text = "&OK"
+        ' Picking a new input re-arms the button after a finished run; during a run it stays Cancel.
+        If btnOK.Text <> "&Cancel" Then btnOK.Text = "&OK"
     End Sub
 
     Private Sub brnBrowseFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles brnBrowseFolder.Click
@@ -31,7 +31,7 @@ Public Class frmUpdateKES
         If dlgFolder.ShowDialog() = DialogResult.OK Then
             tbxIn.Text = dlgFolder.SelectedPath
         End If
-        btnOK.Text = "&OK"
+        If btnOK.Text <> "&Cancel" Then btnOK.Text = "&OK"
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
@@ -63,13 +63,14 @@ Public Class frmUpdateKES
                     ShowStatus("The specified file was updated.")
                 End If
                 btnOK.Text = "&Done"
+                btnOK.Enabled = True
             Else
                 MessageBox.Show("You must specify an existing file or folder name first.")
                 btnOK.Text = "&OK"
             End If
         ElseIf btnOK.Text = "&Cancel" Then
             bCancel = True
-            ' Stays disabled until the run loop sees the flag and resets the button to "&OK".
+            ' Stays disabled until the run ends and enables the button again.
             btnOK.Enabled = False
         Else
             Me.Close()
@@ -148,6 +149,12 @@ Public Class frmUpdateKES
             ' Counts only files that opened and went through without an exception.
             nFilesSeen += 1
         Catch ex As Exception
+            ' A file that fails after it opened is closed unsaved and its objects are released.
+            If kesFile IsNot Nothing Then kesFile.Close()
+            comRelease(curPage)
+            comRelease(pages)
+            comRelease(rootSection)
+            comRelease(kesFile)
             If MessageBox.Show(ex.Message, "", MessageBoxButtons.OKCancel, _
                 MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Cancel Then
                 bCancel = True
@@ -188,10 +195,10 @@ Public Class frmUpdateKES
 
     ''' <summary>
     ''' The parameter is ByRef so the caller's variable is cleared as well. Only a COM object is
-    ''' released.
+    ''' released; Nothing is passed over.
     ''' </summary>
     Private Sub comRelease(ByRef o As Object)
-        If System.Runtime.InteropServices.Marshal.IsComObject(o) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(o)
+        If o IsNot Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(o) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(o)
         o = Nothing
     End Sub
 

@@ -62,15 +62,28 @@ Public Class FormTests
         Return lines(lines.Length - 1)
     End Function
 
-    ' Shows a new form, sets the options and the path, and clicks OK.
+    ' Shows a new form, sets the options and the path, and clicks OK. With browseFirst, the run's
+    ' first status also clicks Browse for a Folder and closes its dialog before Cancel is clicked.
     Private Shared Function Run(ByVal path As String, ByVal compress As Boolean, Optional ByVal subDirs As Boolean = True,
-                                Optional ByVal cancelOnFirstFile As Boolean = False) As Form
+                                Optional ByVal cancelOnFirstFile As Boolean = False, Optional ByVal browseFirst As Boolean = False) As Form
         Dim form As New UpdateKES.frmUpdateKES()
         form.Show()
         Dim btnOK As Button = Ctl(Of Button)(form, "btnOK")
         If cancelOnFirstFile Then
             AddHandler Ctl(Of TextBox)(form, "tbxStatus").TextChanged,
-                Sub() If btnOK.Text = "&Cancel" AndAlso btnOK.Enabled Then btnOK.PerformClick()
+                Sub()
+                    If btnOK.Text <> "&Cancel" OrElse Not btnOK.Enabled Then Return
+                    If browseFirst Then
+                        Dim closer As New Timer() With {.Interval = 200}
+                        AddHandler closer.Tick, Sub()
+                                                    closer.Stop()
+                                                    Application.OpenForms(Application.OpenForms.Count - 1).Close()
+                                                End Sub
+                        closer.Start()
+                        Ctl(Of Button)(form, "brnBrowseFolder").PerformClick()
+                    End If
+                    If btnOK.Text = "&Cancel" Then btnOK.PerformClick()
+                End Sub
         End If
         Ctl(Of CheckBox)(form, "cbxCompress").Checked = compress
         Ctl(Of CheckBox)(form, "cbxSub").Checked = subDirs
@@ -129,6 +142,17 @@ Public Class FormTests
         Dim btnOK As Button = Ctl(Of Button)(form, "btnOK")
         Assert.Equal("&OK", btnOK.Text)
         Assert.True(btnOK.Enabled)
+
+        ' A browse click while the folder runs leaves Cancel in force.
+        Assert.EndsWith(" 1 files were inspected.", LastStatus(Run(dir, False, True, True, True)))
+
+        ' Cancel on one file: the file is finished and Done closes the window.
+        form = Run(MakeKes("c.kes", "1.cpc"), False, True, True)
+        Assert.Equal("The specified file was updated.", LastStatus(form))
+        btnOK = Ctl(Of Button)(form, "btnOK")
+        Assert.Equal("&Done", btnOK.Text)
+        btnOK.PerformClick()
+        Assert.True(form.IsDisposed)
     End Sub
 
     <Fact>
