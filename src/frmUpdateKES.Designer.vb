@@ -24,7 +24,7 @@ Partial Class frmUpdateKES
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmUpdateKES))
         Me.gbxIn = New System.Windows.Forms.GroupBox()
-        Me.brnBrowseFolder = New System.Windows.Forms.Button()
+        Me.btnBrowseFolder = New System.Windows.Forms.Button()
         Me.btnBrowseFile = New System.Windows.Forms.Button()
         Me.tbxIn = New System.Windows.Forms.TextBox()
         Me.gbxOptions = New System.Windows.Forms.GroupBox()
@@ -48,7 +48,7 @@ Partial Class frmUpdateKES
         '
         Me.gbxIn.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.gbxIn.Controls.Add(Me.brnBrowseFolder)
+        Me.gbxIn.Controls.Add(Me.btnBrowseFolder)
         Me.gbxIn.Controls.Add(Me.btnBrowseFile)
         Me.gbxIn.Controls.Add(Me.tbxIn)
         Me.gbxIn.Location = New System.Drawing.Point(18, 19)
@@ -58,15 +58,15 @@ Partial Class frmUpdateKES
         Me.gbxIn.TabStop = False
         Me.gbxIn.Text = "&KES File or Folder to be Updated"
         '
-        'brnBrowseFolder
+        'btnBrowseFolder
         '
-        Me.brnBrowseFolder.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.brnBrowseFolder.Location = New System.Drawing.Point(531, 50)
-        Me.brnBrowseFolder.Name = "brnBrowseFolder"
-        Me.brnBrowseFolder.Size = New System.Drawing.Size(126, 26)
-        Me.brnBrowseFolder.TabIndex = 2
-        Me.brnBrowseFolder.Text = "Browse for a Fo&lder..."
-        Me.brnBrowseFolder.UseVisualStyleBackColor = True
+        Me.btnBrowseFolder.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnBrowseFolder.Location = New System.Drawing.Point(531, 50)
+        Me.btnBrowseFolder.Name = "btnBrowseFolder"
+        Me.btnBrowseFolder.Size = New System.Drawing.Size(126, 26)
+        Me.btnBrowseFolder.TabIndex = 2
+        Me.btnBrowseFolder.Text = "Browse for a Fo&lder..."
+        Me.btnBrowseFolder.UseVisualStyleBackColor = True
         '
         'btnBrowseFile
         '
@@ -210,7 +210,7 @@ Partial Class frmUpdateKES
 
     End Sub
     Friend WithEvents gbxIn As System.Windows.Forms.GroupBox
-    Friend WithEvents brnBrowseFolder As System.Windows.Forms.Button
+    Friend WithEvents btnBrowseFolder As System.Windows.Forms.Button
     Friend WithEvents btnBrowseFile As System.Windows.Forms.Button
     Friend WithEvents tbxIn As System.Windows.Forms.TextBox
     Friend WithEvents gbxOptions As System.Windows.Forms.GroupBox

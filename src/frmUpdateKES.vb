@@ -23,7 +23,7 @@ Public Class frmUpdateKES
         If btnOK.Text <> "&Cancel" Then btnOK.Text = "&OK"
     End Sub
 
-    Private Sub brnBrowseFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles brnBrowseFolder.Click
+    Private Sub btnBrowseFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowseFolder.Click
         Dim dlgFolder As New FolderBrowserDialog()
         dlgFolder.Description = "Select a folder containing KES files to be updated."
         dlgFolder.SelectedPath = Environment.GetFolderPath(Environment.SpecialFolder.Personal)

@@ -80,7 +80,7 @@ Public Class FormTests
                                                     Application.OpenForms(Application.OpenForms.Count - 1).Close()
                                                 End Sub
                         closer.Start()
-                        Ctl(Of Button)(form, "brnBrowseFolder").PerformClick()
+                        Ctl(Of Button)(form, "btnBrowseFolder").PerformClick()
                     End If
                     If btnOK.Text = "&Cancel" Then btnOK.PerformClick()
                 End Sub
