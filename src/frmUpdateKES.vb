@@ -17,7 +17,7 @@ Public Class frmUpdateKES
         dlgOpen.Multiselect = False
         dlgOpen.Title = "Select a KES file to be updated."
         If dlgOpen.ShowDialog() = DialogResult.OK Then
-            tbxIn.Text() = dlgOpen.FileName
+            tbxIn.Text = dlgOpen.FileName
         End If
         ' Picking a new input re-arms the button after a finished run; during a run it stays Cancel.
         If btnOK.Text <> "&Cancel" Then btnOK.Text = "&OK"
